@@ -1,0 +1,47 @@
+Imports Microsoft.Win32
+
+Public Class obriroRegistryCls 
+  Private pVal As String
+  Private KeyName As String
+  Private SubKeyName As String
+
+  Public Sub New(ByVal RegistryKeyName As String, ByVal RegistrySubKeyName As String)
+    KeyName = RegistryKeyName
+    SubKeyName = RegistrySubKeyName
+    GetStateInfo()
+  End Sub
+
+  Public Property LastFile() As String
+    Get
+      LastFile = pVal
+    End Get
+    Set(ByVal Val As String)
+      pVal = Val
+    End Set
+  End Property
+
+  Public Sub SaveStateInfo(ByVal Val2 As String)
+    Dim RegKey As RegistryKey
+    RegKey = Registry.CurrentUser.CreateSubKey(KeyName)
+    ' Writes only to the registry; LastFile keeps its old value until set.
+    RegKey.SetValue(SubKeyName, Val2)
+  End Sub
+
+  Public Sub GetStateInfo()
+    Dim RegKey As RegistryKey = Registry.CurrentUser
+    Dim Val As Object
+
+    Try
+      ' A missing key returns Nothing, so GetValue throws and the catch falls back to an empty
+      ' string.
+      RegKey = RegKey.OpenSubKey(KeyName)
+      Val = RegKey.GetValue(SubKeyName)
+      pVal = Val
+
+    Catch ex As Exception
+      pVal = "" 'default values...
+
+    End Try
+  End Sub
+
+End Class
