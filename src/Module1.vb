@@ -83,7 +83,7 @@ Module Module1
     'ファインダーに保存用フォルダ名を指定
     Public Function Day_folder() As String
         Dim filen As String
-        filen = Year(Today()) & "_" & NumOdr(Month(Today()), 2) & NumOdr(Day(Today()), 2)
+        filen = Year(Today()) & "_" & NumOdr(Month(Today()), 2) & NumOdr(Microsoft.VisualBasic.Day(Today()), 2)
         Return filen
     End Function
     Public Function Time_Folder() As String
