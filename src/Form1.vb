@@ -661,8 +661,8 @@ Friend Class Form1
         ' Jet reads the first row as field names by default, so these headers are what the
         ' recordset looks fields up by.
         sheet.Cells(1, 1) = "#"
-        sheet.Cells(1, 2) = "x-co."
-        sheet.Cells(1, 3) = "y-co."
+        sheet.Cells(1, 2) = "x-coordinate"
+        sheet.Cells(1, 3) = "y-coordinate"
         sheet.Cells(1, 4) = "area"
         Dim mDay As String = Day_folder()
         Dim mTime As String = Time_Folder()
