@@ -6,8 +6,8 @@ Public Class obriroImageAnalysing
     Private StoredBMP As Bitmap		'処理実行前の原画を退避する領域
     Private StoredBMP2 As Bitmap
     ''' <summary>
-    ''' i and k are fields, not locals: every scan loop in the class, BMPlines included, writes
-    ''' them.
+    ''' i and k are fields, not locals: most scan loops in the class, BMPlines included, write
+    ''' them, so a loop that calls Ellipse counts with a local of its own.
     ''' </summary>
     Private i As Short				'X座標
     Private k As Short				'Y座標
@@ -646,9 +646,10 @@ Public Class obriroImageAnalysing
                 SigmaY(i) = SigmaY(i) / Count_Area(i)
                 SigmaXY(i) = SigmaXY(i) / Count_Area(i)
                 ssigma = (SigmaX(i) + SigmaY(i)) / 2
-                ' This is the half-spread of the two eigenvalues of the 2x2 moment matrix, since
-                ' ssigma² − XY product + c² equals ((SigmaX − SigmaY)/2)² + c².
-                wsigma = (ssigma ^ 2 - SigmaX(i) * SigmaY(i) + SigmaXY(i) ^ 2) ^ 0.5
+                ' This is the half-spread of the two eigenvalues of the 2x2 moment matrix. It is
+                ' taken as ((SigmaX − SigmaY)/2)² + c², which equals ssigma² − XY product + c² but
+                ' can't round below 0 into a NaN root for a round group.
+                wsigma = (((SigmaX(i) - SigmaY(i)) / 2) ^ 2 + SigmaXY(i) ^ 2) ^ 0.5
                 SigmaXX(i) = ssigma + wsigma
                 SigmaYY(i) = ssigma - wsigma
                 ' 4 times the square root of a principal variance gives a full axis length for a
@@ -712,6 +713,7 @@ Public Class obriroImageAnalysing
         Next
     End Sub
     Sub PaintRegion(ByVal Mode As Short)
+        Dim i As Short
         For i = RectX1 To RectX2
             For k = RectY1 To RectY2
                 If (i < tmpBMP.Width And k < tmpBMP.Height) Then
