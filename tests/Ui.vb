@@ -80,16 +80,20 @@ Module Ui
     ''' <summary>A white plate with red discs, each given as centre x, centre y and radius.</summary>
     Function Plate(ByVal width As Integer, ByVal height As Integer, ParamArray discs As Integer()()) As Bitmap
         Dim bmp As New Bitmap(width, height)
-        For x As Integer = 0 To width - 1
-            For y As Integer = 0 To height - 1
-                bmp.SetPixel(x, y, Color.White)
-                For Each d In discs
-                    If (x - d(0)) ^ 2 + (y - d(1)) ^ 2 <= d(2) ^ 2 Then bmp.SetPixel(x, y, ColonyRed)
-                Next
-            Next
+        Fill(bmp, Color.White, Function(x, y) True)
+        For Each d In discs
+            Fill(bmp, ColonyRed, Function(x, y) (x - d(0)) ^ 2 + (y - d(1)) ^ 2 <= d(2) ^ 2)
         Next
         Return bmp
     End Function
+
+    Sub Fill(ByVal bmp As Bitmap, ByVal colour As Color, ByVal inside As Func(Of Integer, Integer, Boolean))
+        For x As Integer = 0 To bmp.Width - 1
+            For y As Integer = 0 To bmp.Height - 1
+                If inside(x, y) Then bmp.SetPixel(x, y, colour)
+            Next
+        Next
+    End Sub
 
     Function SavePlate(ByVal bmp As Bitmap) As String
         Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".png")
