@@ -37,12 +37,18 @@ Module Ui
         Raise(target, eventName, New MouseEventArgs(button, 1, x, y, 0))
     End Sub
 
-    ''' <summary>Runs the action on the form's thread once that thread takes messages again.</summary>
+    ''' <summary>
+    ''' Runs the action on the form's thread once that thread takes messages again; not at all
+    ''' once the test has closed the form.
+    ''' </summary>
     Sub Later(ByVal form As Form, ByVal action As Action)
         Dim timer As Threading.Timer = Nothing
         timer = New Threading.Timer(Sub(state)
                                         timer.Dispose()
-                                        form.BeginInvoke(action)
+                                        Try
+                                            form.BeginInvoke(action)
+                                        Catch closed As InvalidOperationException
+                                        End Try
                                     End Sub, Nothing, 200, Timeout.Infinite)
     End Sub
 
