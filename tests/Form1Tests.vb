@@ -32,7 +32,7 @@ Public Class Form1Tests
             Assert.Equal("Selct recognized area and color.", StatusText(form, 0))
             Assert.Equal(ColonyRed.ToArgb(), Shown(form).GetPixel(60, 60).ToArgb())
 
-            Dim notAnImage As String = IO.Path.GetTempFileName()
+            Dim notAnImage As String = NewFile()
             IO.File.WriteAllText(notAnImage, "no picture here")
             Assert.Equal("This file is unsupported.", Answer(form, Sub() Click(form.Button3), notAnImage))
             Assert.Equal(New Size(300, 240), form.Picture1.Size)

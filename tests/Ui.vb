@@ -59,14 +59,13 @@ Module Ui
     Function Answer(ByVal form As Form, ByVal stepTaken As Action, Optional ByVal fileName As String = Nothing) As String
         Dim said As String = Nothing
         Dim done As Boolean
-        Dim answered As New List(Of Form)
         Dim reply As Action = Nothing
         reply = Sub()
                     If done Then Exit Sub
                     Later(form, reply)
-                    Dim modal As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal AndAlso Not answered.Contains(f))
+                    ' A window that is not ready yet ignores the answer and gets it again.
+                    Dim modal As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Modal)
                     If modal Is Nothing Then Exit Sub
-                    answered.Add(modal)
                     If modal.GetType().Name = "MessageBoxForm" Then
                         said = CStr(modal.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(modal))
                         modal.Close()
@@ -101,8 +100,18 @@ Module Ui
         Next
     End Sub
 
+    ''' <summary>
+    ''' A file in a folder of its own that the file dialog shows without thumbnails: Mono's dialog
+    ''' hangs when Open is pressed while it draws thumbnails of image files.
+    ''' </summary>
+    Function NewFile() As String
+        Dim folder As String = IO.Path.Combine(IO.Path.GetTempPath(), "ColonyCounterTests")
+        IO.Directory.CreateDirectory(folder)
+        Return IO.Path.Combine(folder, Guid.NewGuid().ToString() & ".plate")
+    End Function
+
     Function SavePlate(ByVal bmp As Bitmap) As String
-        Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".png")
+        Dim file As String = NewFile()
         bmp.Save(file, Imaging.ImageFormat.Png)
         Return file
     End Function
