@@ -635,6 +635,12 @@ Friend Class Form1
         Dim excel As Excel.Application
         Dim book As Excel.Workbook
         Dim sheet As Excel.Worksheet
+        ' Excel processes that run before the export, the user's own among them, are left running.
+        Dim oWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate}")
+        Dim oldExcel As New ArrayList
+        For Each oProc As Object In oWMI.ExecQuery("select * from Win32_Process where Name='excel.exe'")
+            oldExcel.Add(oProc.ProcessId)
+        Next
 
         Try
             ' Excelオブジェクトを生成します
@@ -727,10 +733,9 @@ Friend Class Form1
         '接続を閉じる
         cn.Close()
 
-        Dim oWMI As Object = GetObject("winmgmts:{impersonationLevel=impersonate}")
         Dim oProcs As Object = oWMI.ExecQuery("select * from Win32_Process where Name='excel.exe'")
         For Each oProc As Object In oProcs
-            oProc.Terminate()
+            If Not oldExcel.Contains(oProc.ProcessId) Then oProc.Terminate()
         Next
 
         If LangMode = 1 Then

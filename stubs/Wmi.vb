@@ -1,6 +1,7 @@
 ' Stand-in for WMI's winmgmts moniker, which can't be had here: the runtime's GetObject with a path
 ' throws. Form1's unqualified GetObject finds this one first, as it stands in the program's namespace.
-' ExecQuery answers a Win32_Process query by Name from the processes running on this machine.
+' ExecQuery answers a Win32_Process query by Name from the processes running on this machine;
+' each gives its ProcessId and can be terminated.
 Namespace ColonyCounter
 
     Public Module WmiMoniker
@@ -26,6 +27,12 @@ Namespace ColonyCounter
         Friend Sub New(ByVal proc As Process)
             Me.proc = proc
         End Sub
+
+        Public ReadOnly Property ProcessId As Integer
+            Get
+                Return proc.Id
+            End Get
+        End Property
 
         Public Sub Terminate()
             proc.Kill()

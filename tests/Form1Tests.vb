@@ -174,8 +174,15 @@ Public Class Form1Tests
     <Fact>
     Public Sub ExcelOutputWritesTheGridToAFileInTheProgramFolder()
         Dim before As String() = IO.Directory.GetFiles(Application.StartupPath, "*.xls")
-        Using form As Form1 = Counted()
-            Assert.Equal("excel file was created.", Answer(form, Sub() Click(form.Button4)))
+        ' An Excel that the user has open keeps running.
+        Dim usersExcel As String = IO.Path.Combine(IO.Path.GetDirectoryName(NewFile()), "excel")
+        IO.File.Copy("/bin/sleep", usersExcel, True)
+        Using running As Diagnostics.Process = Diagnostics.Process.Start(usersExcel, "60")
+            Using form As Form1 = Counted()
+                Assert.Equal("excel file was created.", Answer(form, Sub() Click(form.Button4)))
+            End Using
+            Assert.False(running.HasExited)
+            running.Kill()
         End Using
         Dim written As String = IO.Directory.GetFiles(Application.StartupPath, "*.xls").Except(before).Single()
         Try
