@@ -260,10 +260,14 @@ Public Class obriroImageAnalysing
         Else '縦線
             If y2 < y1 Then
                 For i = y2 To y1
-                    tmpBMP.SetPixel(x1, i / Bairitu, tmpColor1)
+                    If x1 >= 0 And i >= 0 Then
+                        tmpBMP.SetPixel(x1, i / Bairitu, tmpColor1)
+                    End If
                 Next
             Else : For i = y1 To y2
-                    tmpBMP.SetPixel(x1, i / Bairitu, tmpColor1)
+                    If x1 >= 0 And i >= 0 Then
+                        tmpBMP.SetPixel(x1, i / Bairitu, tmpColor1)
+                    End If
                 Next
             End If
         End If

@@ -98,6 +98,16 @@ Public Class Form1Tests
             Next
             Assert.Equal(Color.DarkCyan.ToArgb(), bmp.GetPixel(115, 150).ToArgb())
         End Using
+
+        ' A colony at the top edge, whose fitted long axis reaches above the picture.
+        Dim topPlate As Bitmap = Plate(300, 240, {60, 120, 7})
+        Fill(topPlate, ColonyRed, Function(x, y) x >= 144 AndAlso x <= 154 AndAlso y <= 11)
+        Using form As Form1 = Start()
+            LoadAndMark(form, SavePlate(topPlate), 0, 0, 299, 239)
+            Click(form.Button2)
+            Click(form.Button1)
+            Assert.Equal("2", form.TextBox3.Text)
+        End Using
     End Sub
 
     <Fact>
