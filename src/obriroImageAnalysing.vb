@@ -416,7 +416,7 @@ Public Class obriroImageAnalysing
         For i = RectX1 To RectX2            'x軸全域探索
             For k = RectY1 To RectY2        'y軸全域探索
                 '楕円形範囲のみ探索
-                If i < tmpBMP.Width And k < tmpBMP.Height Then
+                If i > 0 And k > 0 And i < tmpBMP.Width And k < tmpBMP.Height Then
                     ' Only points inside the ellipse inscribed in the search rectangle are tested.
                     If (((i - CenterX) / stmpW) ^ 2) + (((k - CenterY) / stmpH) ^ 2) <= 1 Then
                         MainColor = tmpBMP.GetPixel(i - 1, k - 1) '一度整数型に変換（変換しないと作業量が増大）

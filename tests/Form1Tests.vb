@@ -79,6 +79,11 @@ Public Class Form1Tests
             Dim bmp As Bitmap = Shown(form)
             Assert.Equal(Color.DarkCyan.ToArgb(), bmp.GetPixel(180, 150).ToArgb())
             Assert.Equal(Color.White.ToArgb(), bmp.GetPixel(150, 100).ToArgb())
+
+            ' An area dragged from the picture's corner.
+            Drag(form, 0, 0, 298, 238)
+            Click(form.Button2)
+            Assert.Equal(Color.DarkCyan.ToArgb(), Shown(form).GetPixel(180, 150).ToArgb())
         End Using
     End Sub
 
