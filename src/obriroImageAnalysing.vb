@@ -168,6 +168,7 @@ Public Class obriroImageAnalysing
     Sub TotalInitialize()   '累積関連初期化
         ' Needs Load first; ttlPixel is sized to the working image.
         ReDim ttlPixel(tmpBMP.Width - 1, tmpBMP.Height - 1)
+        ReDim ttlmissIt(5000)
         ttlNumB = 0
         ttlNumInit = 0
         numInitBefore = 0

@@ -88,6 +88,11 @@ Public Class AnalyserTests
         Assert.Equal("60,50,5,1,0,78" & vbCrLf, analyser.FileOutput1())
         analyser.ReverseBlob(clicked)
         Assert.Equal(2, analyser.DrawEllipse())
+
+        ' A new start forgets the removals.
+        analyser.ReverseBlob(1)
+        analyser.TotalInitialize()
+        Assert.Equal(1, analyser.MakeBlob(60, 50, 5))
     End Sub
 
 End Class
