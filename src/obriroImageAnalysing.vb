@@ -922,6 +922,7 @@ Public Class obriroImageAnalysing
         ttlJusinX(ttlNumB) = x1					   		 'X座標重心
         ttlJusinY(ttlNumB) = y1  	    	 	    	 'Y座標重心
         ttlNumB = ttlNumB + 1
+        numInitBefore = numInitBefore + 1
 
         For i = x1 - r To x1 + r
             For k = y1 - r To y1 + r

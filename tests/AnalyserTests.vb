@@ -60,6 +60,8 @@ Public Class AnalyserTests
         Dim analyser As New obriroImageAnalysing
         analyser.Load(first)
         analyser.TotalInitialize()
+        ' A colony added by hand before the passes takes the first entry.
+        analyser.MakeBlob(30, 30, 5)
         For Each bmp As Bitmap In {first, Plate(300, 240, {100, 120, 7}, {150, 60, 7})}
             Analysed(bmp, analyser)
             analyser.SelectDistance2()
@@ -67,9 +69,10 @@ Public Class AnalyserTests
             analyser.TotalAreaBlotting()
             analyser.AddBlobData()
         Next
-        Assert.Equal(3, analyser.DrawEllipse())
-        Assert.Equal(3, analyser.ToTalnumInit_return)
-        Assert.Equal(3, analyser.ttlPixel_return(151, 61))
+        Assert.Equal(4, analyser.DrawEllipse())
+        Assert.Equal(4, analyser.ToTalnumInit_return)
+        Assert.Equal(4, analyser.ttlPixel_return(151, 61))
+        Assert.Equal(151, analyser.ClickedCenterX(4))
         Assert.Equal(0, analyser.ttlPixel_return(150, 120))
     End Sub
 
