@@ -91,6 +91,8 @@ Friend Class Form1
 		pen1.Width = 1
         g.DrawRectangle(pen1, mRectX1, mRectY1, CType(mRectX2 - mRectX1, Short), CType(mRectY2 - mRectY1, Short))
         g.DrawEllipse(pen1, mRectX1, mRectY1, CType(mRectX2 - mRectX1, Short), CType(mRectY2 - mRectY1, Short))
+        pen1.Dispose()
+        g.Dispose()
 		
 	End Sub
 	Private Sub Draw_Hani2()
@@ -171,6 +173,8 @@ Friend Class Form1
             Case 2
             Case 3
         End Select
+        pen.Dispose()
+        g.Dispose()
 
     End Sub
 	
@@ -235,6 +239,7 @@ Friend Class Form1
         AfterLoad = False
         If OpenFileDialog1.ShowDialog() = System.Windows.Forms.DialogResult.OK Then
             tmpFileName = OpenFileDialog1.FileName
+            Dim oldStore As Bitmap = BmpStore, oldBmp1 As Bitmap = Bmp1
             Try
                 ' BmpStore is handed to the analyser and Bmp1 is displayed. A failure in either
                 ' shows the message and leaves the previous image in place.
@@ -254,6 +259,8 @@ Friend Class Form1
             DefWidth = CShort(BmpStore.Width)
 
             Picture1.Image = Bmp1
+            ' The previous file's bitmaps are let go once the new ones are in place.
+            If oldBmp1 IsNot Nothing Then oldStore.Dispose() : oldBmp1.Dispose()
             Bairitu = 1
 
             ' Picture1 uses StretchImage, so setting its size is what applies the zoom.

@@ -88,8 +88,9 @@ Module Module1
     End Function
     Public Function Time_Folder() As String
         Dim filen As String
+        Dim tmpTime As Date = TimeOfDay
         ' Hour 9, minute 5, second 7 gives "090507".
-        filen = NumOdr(Hour(TimeOfDay), 2) & NumOdr(Minute(TimeOfDay), 2) & NumOdr(Second(TimeOfDay), 2)
+        filen = NumOdr(Hour(tmpTime), 2) & NumOdr(Minute(tmpTime), 2) & NumOdr(Second(tmpTime), 2)
         Return filen
     End Function
 

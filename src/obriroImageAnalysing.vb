@@ -389,6 +389,8 @@ Public Class obriroImageAnalysing
                 Case 2
                     BMPlines(tmpLX * Bairitu, tmpLY * Bairitu, tX * Bairitu, tY * Bairitu, Color.GreenYellow) '短径線
             End Select
+            Pen1.Dispose()
+            Pen2.Dispose()
         End If
     End Sub
     Sub ColorSelect(ByVal RedMax As Short, ByVal RedMin As Short, ByVal BlueMax As Short, _

@@ -25,6 +25,7 @@ Public Class obriroRegistryCls
     RegKey = Registry.CurrentUser.CreateSubKey(KeyName)
     ' Writes only to the registry; LastFile keeps its old value until set.
     RegKey.SetValue(SubKeyName, Val2)
+    RegKey.Close()
   End Sub
 
   Public Sub GetStateInfo()
@@ -37,6 +38,7 @@ Public Class obriroRegistryCls
       RegKey = RegKey.OpenSubKey(KeyName)
       Val = RegKey.GetValue(SubKeyName)
       pVal = Val
+      RegKey.Close()
 
     Catch ex As Exception
       pVal = "" 'default values...
