@@ -198,6 +198,7 @@ Friend Class Form1
             Else
                 ContextMenu1.Show(Picture1, tPoint)
             End If
+            g.Dispose()
             Exit Sub
         End If
 
@@ -216,6 +217,7 @@ Friend Class Form1
                 Draw_Hani()
             Case 3
         End Select
+        g.Dispose()
     End Sub
 
     Private Sub Picture1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
