@@ -105,7 +105,6 @@ Friend Class Form1
 	End Sub
 	
 	Private Sub Picture1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseUp
-        Dim True1 As Boolean = True
         ' MouseButtons.Left/Right/Middle are &H100000/&H200000/&H400000, so this division yields
         ' 1/2/4, the VB6 button constants.
         Dim Button As Short = eventArgs.Button \ &H100000
@@ -116,7 +115,7 @@ Friend Class Form1
 		
 		Select Case WorkState
 			Case 1
-				If MouseClicked = True1 Then
+				If MouseClicked = True Then
                     mRectX2 = X
                     mRectY2 = Y
                     ' Clamp the drag end to the picture, then force X2>=X1 and Y2>=Y1. A drag up
@@ -146,7 +145,6 @@ Friend Class Form1
 
     Private Sub Picture1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseMove
 
-        Dim True1 As Boolean = True
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim g As Graphics
         Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
@@ -157,7 +155,7 @@ Friend Class Form1
         Dim pen As New Pen(Color.Yellow, 2)
         Select Case WorkState
             Case 1
-                If MouseClicked = True1 Then
+                If MouseClicked = True Then
                     mRectX2 = CShort(X)
                     mRectY2 = CShort(Y)
 
@@ -221,15 +219,14 @@ Friend Class Form1
     End Sub
 
     Private Sub Picture1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Picture1.Paint
-        Dim True1 As Boolean = True
         If DoNotDraw = False Then
             ImgAnalyse.DrawPicture(e, Bairitu)
 
         End If
         ' The overlay is redrawn on every paint after a load, so zooming or scrolling keeps the
         ' marked area visible.
-        If AfterLoad = True1 Then
-            If CirclePlaced = True1 Then
+        If AfterLoad = True Then
+            If CirclePlaced = True Then
                 Draw_Hani()
             End If
         End If
@@ -536,9 +533,8 @@ Friend Class Form1
     End Sub
 
     Private Sub CheckBox1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim True1 As Boolean = True
 
-        If CheckBox1.Checked = True1 Then
+        If CheckBox1.Checked = True Then
             DoNotDraw2 = True
             Picture1.Refresh()
         Else

@@ -442,7 +442,6 @@ Public Class obriroImageAnalysing
         Next
     End Sub
     Sub CountBlobs() 'IDを付する（グループに分ける）
-        Dim lTrue As Boolean = True
         ' Unlike CountBlob2, this neither resets numB nor sizes the per-group arrays, so labels
         ' continue from the previous count.
         ReDim Fuchi(tmpBMP.Width, tmpBMP.Height)
@@ -450,10 +449,10 @@ Public Class obriroImageAnalysing
 
         For i = RectX1 To RectX2
             For k = RectY1 To RectY2
-                If Hantei(i, k) = lTrue Then
+                If Hantei(i, k) = True Then
                     Dim NewBlob As Boolean = False
                     ' A pixel takes the label from above first, then from the upper-left diagonal.
-                    If Hantei(i, k - 1) = lTrue Then
+                    If Hantei(i, k - 1) = True Then
                         Pixel2(i, k) = Pixel2(i, k - 1)
                         If Hantei(i, k + 1) = False Then
                             Fuchi(i, k) = True
@@ -462,7 +461,7 @@ Public Class obriroImageAnalysing
                         ElseIf Hantei(i + 1, k) = False Then
                             Fuchi(i, k) = True
                         End If
-                    ElseIf Hantei(i - 1, k - 1) = lTrue Then
+                    ElseIf Hantei(i - 1, k - 1) = True Then
                         Pixel2(i, k) = Pixel2(i - 1, k - 1)
                         Fuchi(i, k) = True
                     Else : Fuchi(i, k) = True
@@ -476,7 +475,7 @@ Public Class obriroImageAnalysing
                                 Group(numB) = numB
                                 NewBlob = True
                                 Exit For
-                            ElseIf Hantei(i - 1, k + Col1) = lTrue And Pixel2(i - 1, k + Col1) <> 0 Then
+                            ElseIf Hantei(i - 1, k + Col1) = True And Pixel2(i - 1, k + Col1) <> 0 Then
                                 Pixel2(i, k) = Pixel2(i - 1, k + Col1)
                                 Exit For
                             End If
@@ -507,7 +506,6 @@ Public Class obriroImageAnalysing
         Next
     End Sub
     Function CountBlob2() As Short  'IDを付する
-        Dim lTrue As Boolean = True
 
         ReDim Fuchi(tmpBMP.Width, tmpBMP.Height)
         ReDim Pixel2(tmpBMP.Width, tmpBMP.Height)
@@ -517,9 +515,9 @@ Public Class obriroImageAnalysing
         For i = RectX1 To RectX2
             For k = RectY1 To RectY2
                 If i < tmpBMP.Width And k < tmpBMP.Height Then
-                    If Hantei(i, k) = lTrue Then
+                    If Hantei(i, k) = True Then
                         Dim NewBlob As Boolean = False
-                        If Hantei(i, k - 1) = lTrue Then
+                        If Hantei(i, k - 1) = True Then
                             Pixel2(i, k) = Pixel2(i, k - 1)
                             If Hantei(i, k + 1) = False Then
                                 Fuchi(i, k) = True
@@ -528,7 +526,7 @@ Public Class obriroImageAnalysing
                             ElseIf Hantei(i + 1, k) = False Then
                                 Fuchi(i, k) = True
                             End If
-                        ElseIf Hantei(i - 1, k - 1) = lTrue Then
+                        ElseIf Hantei(i - 1, k - 1) = True Then
                             Pixel2(i, k) = Pixel2(i - 1, k - 1)
                             Fuchi(i, k) = True
                         Else : Fuchi(i, k) = True
@@ -545,7 +543,7 @@ Public Class obriroImageAnalysing
                                     Group(numB) = numB
                                     NewBlob = True
                                     Exit For
-                                ElseIf Hantei(i - 1, k + Col1) = lTrue And Pixel2(i - 1, k + Col1) <> 0 Then
+                                ElseIf Hantei(i - 1, k + Col1) = True And Pixel2(i - 1, k + Col1) <> 0 Then
                                     Pixel2(i, k) = Pixel2(i - 1, k + Col1)
                                     Exit For
                                 End If
@@ -585,7 +583,6 @@ Public Class obriroImageAnalysing
         CountBlob2 = numB
     End Function
     Sub SelectSize() 'サイズによる選択
-        Dim lTrue As Boolean = True
         For i = RectX1 To RectX2
             For k = RectY1 To RectY2
                 If i < tmpBMP.Width And k < tmpBMP.Height Then
@@ -596,7 +593,7 @@ Public Class obriroImageAnalysing
                         Count_Area(Group(Pixel2(i, k))) = Count_Area(Group(Pixel2(i, k))) + 1
                         JusinX(Group(Pixel2(i, k))) = JusinX(Group(Pixel2(i, k))) + i
                         JusinY(Group(Pixel2(i, k))) = JusinY(Group(Pixel2(i, k))) + k
-                        If Fuchi(i, k) = lTrue Then
+                        If Fuchi(i, k) = True Then
                             Count_Fuchi(Group(Pixel2(i, k))) = Count_Fuchi(Group(Pixel2(i, k))) + 1
                         End If
                     End If
