@@ -105,11 +105,6 @@ Friend Class Form1
 	End Sub
 	
 	Private Sub Picture1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseUp
-        ' MouseButtons.Left/Right/Middle are &H100000/&H200000/&H400000, so this division yields
-        ' 1/2/4, the VB6 button constants.
-        Dim Button As Short = eventArgs.Button \ &H100000
-		' Shift/Control/Alt are &H10000/&H20000/&H40000, so this gives the VB6 shift mask 1/2/4.
-		Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
 		Dim X As Single = eventArgs.X
 		Dim Y As Single = eventArgs.Y
 		
@@ -145,14 +140,9 @@ Friend Class Form1
 
     Private Sub Picture1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseMove
 
-        Dim Button As Short = eventArgs.Button \ &H100000
-        Dim g As Graphics
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
 
-        g = Picture1.CreateGraphics
-        Dim pen As New Pen(Color.Yellow, 2)
         Select Case WorkState
             Case 1
                 If MouseClicked = True Then
@@ -171,17 +161,16 @@ Friend Class Form1
             Case 2
             Case 3
         End Select
-        pen.Dispose()
-        g.Dispose()
 
     End Sub
 	
     Private Sub Picture1_MouseDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Picture1.MouseDown
 
         Dim tPoint As Point
+        ' MouseButtons.Left/Right/Middle are &H100000/&H200000/&H400000, so this division yields
+        ' 1/2/4, the VB6 button constants.
         Dim Button As Short = eventArgs.Button \ &H100000
         Dim g As Graphics
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim X As Single = eventArgs.X
         Dim Y As Single = eventArgs.Y
 
@@ -591,9 +580,6 @@ Friend Class Form1
 
     Private Sub Panel1_MouseMove(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseMove
         Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
-        Dim X As Single = eventArgs.X
-        Dim Y As Single = eventArgs.Y
         If Button <> VB6.MouseButtonConstants.LeftButton Then Exit Sub
 
         ' Only a left-button drag over the swatch updates the picked colour.
@@ -602,7 +588,6 @@ Friend Class Form1
 
     Private Sub Panel1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseUp
         Dim Button As Short = eventArgs.Button \ &H100000
-        Dim Shift As Short = System.Windows.Forms.Control.ModifierKeys \ &H10000
         Dim R, G, B, Toleran As Short
         If Button <> VB6.MouseButtonConstants.LeftButton Then Exit Sub
 

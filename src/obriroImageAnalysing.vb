@@ -315,9 +315,6 @@ Public Class obriroImageAnalysing
             Dim tmpH As Single		'単短径
             tmpW = r		'楕円の開始点を0度（楕円上の点A）とする
             tmpH = r * h
-            Dim Pen1 As Pen = New Pen(Color.Red)
-            Dim Pen2 As Pen = New Pen(Color.BlueViolet)
-            Pen1.Width = 1
             Dim cc As Short
             ' The extra 14 plus the loop's own step of 1 makes 15-degree steps: 0, 15 … 345, 360,
             ' which is 24 segments. Odd multiples of 15 are odd, so segment colours alternate.
@@ -389,8 +386,6 @@ Public Class obriroImageAnalysing
                 Case 2
                     BMPlines(tmpLX * Bairitu, tmpLY * Bairitu, tX * Bairitu, tY * Bairitu, Color.GreenYellow) '短径線
             End Select
-            Pen1.Dispose()
-            Pen2.Dispose()
         End If
     End Sub
     Sub ColorSelect(ByVal RedMax As Short, ByVal RedMin As Short, ByVal BlueMax As Short, _
