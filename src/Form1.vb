@@ -89,8 +89,8 @@ Friend Class Form1
 		Dim g As Graphics = Picture1.CreateGraphics
 		Dim pen1 As New Pen(Color.Red)
 		pen1.Width = 1
-        g.DrawRectangle(pen1, mRectX1, mRectY1, CType(mRectX2 - mRectX1, Short), CType(mRectY2 - mRectY1, Short))
-        g.DrawEllipse(pen1, mRectX1, mRectY1, CType(mRectX2 - mRectX1, Short), CType(mRectY2 - mRectY1, Short))
+        g.DrawRectangle(pen1, mRectX1, mRectY1, mRectX2 - mRectX1, mRectY2 - mRectY1)
+        g.DrawEllipse(pen1, mRectX1, mRectY1, mRectX2 - mRectX1, mRectY2 - mRectY1)
         pen1.Dispose()
         g.Dispose()
 		
@@ -100,7 +100,7 @@ Friend Class Form1
 		Dim g As Graphics = Picture1.CreateGraphics
 		Dim pen1 As New Pen(Color.Blue)
 		pen1.Width = 1
-        g.DrawRectangle(pen1, SelectX1, SelectY1, CType(SelectX2 - SelectX1, Short), CType(SelectY2 - SelectY1, Short))
+        g.DrawRectangle(pen1, SelectX1, SelectY1, SelectX2 - SelectX1, SelectY2 - SelectY1)
 		
 	End Sub
 	
@@ -583,7 +583,7 @@ Friend Class Form1
         If Button <> VB6.MouseButtonConstants.LeftButton Then Exit Sub
 
         ' Only a left-button drag over the swatch updates the picked colour.
-        Panel1.BackColor = System.Drawing.ColorTranslator.FromOle(GetMouseMoveColr((Handle.ToInt32)))
+        Panel1.BackColor = System.Drawing.ColorTranslator.FromOle(GetMouseMoveColr(Handle.ToInt32))
     End Sub
 
     Private Sub Panel1_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles Panel1.MouseUp
@@ -608,7 +608,7 @@ Friend Class Form1
         If CType(Red2.Text, Short) < 0 Then Red2.Text = "0"
 
         Green1.Text = CStr(G + Toleran)
-        If CType(Green1.Text, Short) > 255 Then Green1.Text = CStr(255)
+        If CType(Green1.Text, Short) > 255 Then Green1.Text = "255"
         Green2.Text = CStr(G - Toleran)
         If CType(Green2.Text, Short) < 0 Then Green2.Text = "0"
 

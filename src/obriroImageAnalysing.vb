@@ -422,9 +422,9 @@ Public Class obriroImageAnalysing
                         ' Masking strips alpha before dividing, so the sign of ToArgb does not
                         ' matter: red 200 gives 200 × 65536 after the mask and 200 after the
                         ' division.
-                        Red = (ColumnNo And 16711680) / 65536
-                        Green = (ColumnNo And 65280) / 256
-                        Blue = ColumnNo And 255
+                        Red = (ColumnNo And &HFF0000) / &H10000
+                        Green = (ColumnNo And &HFF00) / &H100
+                        Blue = ColumnNo And &HFF
 
                         ' Bounds are exclusive; a channel equal to its Min or Max is not selected.
                         If Red > RedMin And Red < RedMax And Blue > BlueMin And Blue < BlueMax And Green > GreenMin And Green < GreenMax Then
@@ -862,8 +862,8 @@ Public Class obriroImageAnalysing
         Dim cc As Short
         For cc = 0 To (ttlNumB - 1)
             If ttlmissIt(cc) = False Then
-                Dim tt As Single = CSng((ttlSgWidth(cc)) / 2)
-                Dim tt2 As Single = (ttlSgHeight(cc)) / (ttlSgWidth(cc))
+                Dim tt As Single = ttlSgWidth(cc) / 2
+                Dim tt2 As Single = ttlSgHeight(cc) / ttlSgWidth(cc)
                 Dim ttAngle As Single = (ttlSgAngle(cc) * 180) / 3.14159265
                 Ellipse(ttlJusinX(cc), ttlJusinY(cc), tt, tt2, ttAngle, 1)
                 ttlNumInit = ttlNumInit + 1
@@ -883,13 +883,13 @@ Public Class obriroImageAnalysing
         ' red; ttlNumInit is not changed here.
         If ttlmissIt(l) = False Then
             ttlmissIt(l) = True
-            Dim tt As Single = CSng((ttlSgWidth(l)) / 2)
-            Dim tt2 As Single = (ttlSgHeight(l)) / (ttlSgWidth(l))
+            Dim tt As Single = ttlSgWidth(l) / 2
+            Dim tt2 As Single = ttlSgHeight(l) / ttlSgWidth(l)
             Dim ttAngle As Single = (ttlSgAngle(l) * 180) / 3.14159265
             Ellipse(ttlJusinX(l), ttlJusinY(l), tt, tt2, ttAngle, 2)
         Else : ttlmissIt(l) = False
-            Dim tt As Single = CSng((ttlSgWidth(l)) / 2)
-            Dim tt2 As Single = (ttlSgHeight(l)) / (ttlSgWidth(l))
+            Dim tt As Single = ttlSgWidth(l) / 2
+            Dim tt2 As Single = ttlSgHeight(l) / ttlSgWidth(l)
             Dim ttAngle As Single = (ttlSgAngle(l) * 180) / 3.14159265
             Ellipse(ttlJusinX(l), ttlJusinY(l), tt, tt2, ttAngle, 1)
         End If
@@ -950,8 +950,8 @@ Public Class obriroImageAnalysing
         For i = 0 To ttlNumB - 1
             If ttlmissIt(i) = False Then
 
-                ssRdiam = CSng(ttlSgWidth(i) / 2)
-                ssLdiam = CSng(ttlSgHeight(i) / ttlSgWidth(i))
+                ssRdiam = ttlSgWidth(i) / 2
+                ssLdiam = ttlSgHeight(i) / ttlSgWidth(i)
                 ssAngle = (ttlSgAngle(i) * 180) / 3.14159265
                 ' Columns are x, y, half long axis, short/long ratio, angle in degrees and pixel
                 ' area, the same values DrawEllipse passes to Ellipse. Removed entries are
