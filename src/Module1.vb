@@ -36,18 +36,18 @@ Module Module1
     End Function
 #End Region
 
-    Public Function NumOdr(ByVal str1 As Integer, ByVal y As Integer) As String
+    Public Function NumOdr(ByVal Num As Integer, ByVal Digits As Integer) As String
         Dim strtxt As String = ""
         Dim si As Short
         ' A number longer than the width gives a negative count, so no zeros are added; NumOdr(7,
         ' 2) gives "07".
-        si = y - str1.ToString.Length
+        si = Digits - Num.ToString.Length
         If si <> 0 Then
             For i As Short = 1 To si
                 strtxt &= "0"
             Next
         End If
-        NumOdr = strtxt & str1
+        NumOdr = strtxt & Num
     End Function
     Public Function AppPath() As String
         Dim lLen As Integer
@@ -68,8 +68,8 @@ Module Module1
     Public Function RegRead(ByVal PropertyName As String) As String
         Dim rc2 As New obriroRegistryCls("Software\Bririno\ColonyPicker", PropertyName)
         ' An absent or empty value reads as "0".
-        If rc2.LastFile = "" Then rc2.LastFile = "0"
-        RegRead = rc2.LastFile
+        If rc2.Value = "" Then rc2.Value = "0"
+        RegRead = rc2.Value
     End Function
 
     'レジストリにファイル名を書く

@@ -3,17 +3,17 @@ Imports Microsoft.Win32
 Public Class obriroRegistryCls 
   Private pVal As String
   Private KeyName As String
-  Private SubKeyName As String
+  Private ValueName As String
 
-  Public Sub New(ByVal RegistryKeyName As String, ByVal RegistrySubKeyName As String)
+  Public Sub New(ByVal RegistryKeyName As String, ByVal RegistryValueName As String)
     KeyName = RegistryKeyName
-    SubKeyName = RegistrySubKeyName
+    ValueName = RegistryValueName
     GetStateInfo()
   End Sub
 
-  Public Property LastFile() As String
+  Public Property Value() As String
     Get
-      LastFile = pVal
+      Value = pVal
     End Get
     Set(ByVal Val As String)
       pVal = Val
@@ -23,8 +23,8 @@ Public Class obriroRegistryCls
   Public Sub SaveStateInfo(ByVal Val2 As String)
     Dim RegKey As RegistryKey
     RegKey = Registry.CurrentUser.CreateSubKey(KeyName)
-    ' Writes only to the registry; LastFile keeps its old value until set.
-    RegKey.SetValue(SubKeyName, Val2)
+    ' Writes only to the registry; Value keeps its old value until set.
+    RegKey.SetValue(ValueName, Val2)
     RegKey.Close()
   End Sub
 
@@ -36,7 +36,7 @@ Public Class obriroRegistryCls
       ' A missing key returns Nothing, so GetValue throws and the catch falls back to an empty
       ' string.
       RegKey = RegKey.OpenSubKey(KeyName)
-      Val = RegKey.GetValue(SubKeyName)
+      Val = RegKey.GetValue(ValueName)
       pVal = Val
       RegKey.Close()
 
