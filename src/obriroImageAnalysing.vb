@@ -422,9 +422,9 @@ Public Class obriroImageAnalysing
                         ' Masking strips alpha before dividing, so the sign of ToArgb does not
                         ' matter: red 200 gives 200 × 65536 after the mask and 200 after the
                         ' division.
-                        Red = (ColumnNo And &HFF0000) / &H10000
-                        Green = (ColumnNo And &HFF00) / &H100
-                        Blue = ColumnNo And &HFF
+                        Red = (ColumnNo And 16711680) / 65536
+                        Green = (ColumnNo And 65280) / 256
+                        Blue = ColumnNo And 255
 
                         ' Bounds are exclusive; a channel equal to its Min or Max is not selected.
                         If Red > RedMin And Red < RedMax And Blue > BlueMin And Blue < BlueMax And Green > GreenMin And Green < GreenMax Then
